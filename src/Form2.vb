@@ -1,0 +1,57 @@
+Public Class Form2
+    Dim references As String
+
+    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        BackgroundWorker1.RunWorkerAsync()
+    End Sub
+
+    Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
+        ' The worker sets label text from its own thread, so this check is turned off to let those
+        ' writes through without an exception.
+        CheckForIllegalCrossThreadCalls = False
+        Application.DoEvents()
+        My.Application.DoEvents()
+        Label4.Text = "Status: Gathering Information..."
+        Application.DoEvents()
+        For Each d As System.IO.DriveInfo In My.Computer.FileSystem.Drives
+            If Not (d.IsReady) Then
+            Else
+                If d.DriveType <> System.IO.DriveType.Fixed And d.DriveType <> System.IO.DriveType.Removable Then
+                Else
+                    Label4.Text = "Status: Currently on drive " + d.RootDirectory.Name + "..."
+                    My.Application.DoEvents()
+                    Dim directories = My.Computer.FileSystem.GetDirectories(d.RootDirectory.Name, FileIO.SearchOption.SearchTopLevelOnly)
+                    For Each secondrun As String In directories
+                        My.Application.DoEvents()
+                        ' A folder that cannot be read ends the search of this top-level folder
+                        ' only; the rest of the drive is still searched.
+                        Try
+                            Dim norderix = My.Computer.FileSystem.GetFiles(secondrun, FileIO.SearchOption.SearchAllSubDirectories, "trainz.exe")
+                            If norderix.Count > 0 Then
+                                For counter As Integer = 0 To norderix.Count - 1
+                                    ' Any match with "bin" anywhere in its path is skipped, and
+                                    ' the match is case-sensitive.
+                                    If Not (norderix(counter).Contains("bin")) Then
+                                        ' Paths are separated by a carriage return alone, with no
+                                        ' line feed.
+                                        references = references + norderix(counter).ToString + ControlChars.Cr
+                                        ' Str puts a leading space before positive numbers, so 1
+                                        ' shows as " 1".
+                                        Label3.Text = Str(Val(Label3.Text) + 1)
+                                    End If
+                                Next
+                            End If
+                        Catch ex As Exception
+
+                        End Try
+                    Next
+                    Application.DoEvents()
+                End If
+            End If
+        Next
+        Label4.Text = "Status: Adding information to file..."
+        Application.DoEvents()
+        My.Computer.FileSystem.WriteAllText(Application.StartupPath + "/trainzversions.dat", references, False)
+        Application.Restart()
+    End Sub
+End Class
