@@ -9,10 +9,11 @@ Public Class Form1
             ' Probes write access with a throwaway file, since the version list is read from and
             ' deleted beside the executable.
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/test.tmp", "test", False)
-            My.Computer.FileSystem.DeleteFile(Application.StartupPath & "/test.tmp", FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+            My.Computer.FileSystem.DeleteFile(Application.StartupPath & "/test.tmp")
         Catch ex As Exception
             MsgBox("This program requires write access to the folder it is running from. The program cannot continue.", MsgBoxStyle.Critical, "Error")
             Application.Exit()
+            Exit Sub
         End Try
         Application.DoEvents()
         ' Form2 is expected to create the version list, because the read below needs the file.
@@ -179,7 +180,7 @@ Public Class Form1
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' With the list gone, Load in the restarted instance opens Form2 again to rebuild it.
-        My.Computer.FileSystem.DeleteFile(Application.StartupPath & "/trainzversions.dat", FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+        My.Computer.FileSystem.DeleteFile(Application.StartupPath & "/trainzversions.dat")
         Application.Restart()
 
     End Sub
