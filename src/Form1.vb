@@ -166,8 +166,8 @@ Public Class Form1
 
                 Try
                     Dim reg7 As Microsoft.Win32.RegistryKey = Registry.ClassesRoot.OpenSubKey("cmpafile\\DefaultIcon", True)
-                    reg6.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe, -421" + Chr(34))
-                    reg6.Close()
+                    reg7.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe, -421" + Chr(34))
+                    reg7.Close()
                 Catch ex As Exception
                 End Try
             End If
