@@ -26,7 +26,7 @@ Public Class Form2
                         ' A folder that cannot be read ends the search of this top-level folder
                         ' only; the rest of the drive is still searched.
                         Try
-                            Dim norderix = My.Computer.FileSystem.GetFiles(secondrun, FileIO.SearchOption.SearchAllSubDirectories, "trainz.exe")
+                            Dim norderix = My.Computer.FileSystem.GetFiles(secondrun, FileIO.SearchOption.SearchAllSubDirectories, "Trainz.exe")
                             If norderix.Count > 0 Then
                                 For counter As Integer = 0 To norderix.Count - 1
                                     ' Any match with "bin" anywhere in its path is skipped, and
@@ -52,6 +52,7 @@ Public Class Form2
         Label4.Text = "Status: Adding information to file..."
         Application.DoEvents()
         My.Computer.FileSystem.WriteAllText(Application.StartupPath + "/trainzversions.dat", references, False)
-        Application.Restart()
+        ' The restart runs on the UI thread, where the old instance can end.
+        Me.Invoke(New MethodInvoker(AddressOf Application.Restart))
     End Sub
 End Class
