@@ -54,11 +54,12 @@ Public Class Drive
         Output("xdotool", "mousemove --window " & Window(name) & " " & x & " " & y & " click 1")
     End Sub
 
-    ' Picks a row of the main window's version list, or a row of the options in "Settings to change".
+    ' Picks a row of the main window's version list.
     Public Shared Sub Pick(row As Integer)
         Press("Trainz Protocol Configuration", 60, 66 + 12 * row)
     End Sub
 
+    ' Ticks a row of the options in "Settings to change".
     Public Shared Sub Tick(row As Integer)
         Press("Settings to change", 40, 25 + 15 * row)
     End Sub
