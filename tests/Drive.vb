@@ -3,6 +3,7 @@
 Public Class Drive
     Implements IDisposable
 
+    Public Const Main = "Trainz Protocol Configuration"
     Public Shared ReadOnly Repo As String = Path.GetFullPath(Path.GetDirectoryName(New Uri(GetType(Drive).Assembly.CodeBase).LocalPath) & "/../../../..")
     Public ReadOnly Root As String = "/var/tmp/trainz-test-" & Guid.NewGuid().ToString("N")
     Private program As Process
@@ -56,7 +57,7 @@ Public Class Drive
 
     ' Picks a row of the main window's version list.
     Public Shared Sub Pick(row As Integer)
-        Press("Trainz Protocol Configuration", 60, 66 + 12 * row)
+        Press(Main, 60, 66 + 12 * row)
     End Sub
 
     ' Ticks a row of the options in "Settings to change".
@@ -75,7 +76,7 @@ Public Class Drive
     Public Sub Dispose() Implements IDisposable.Dispose
         If program IsNot Nothing AndAlso Not program.HasExited Then program.Kill()
         program?.WaitForExit()
-        Until(Function() Window("Trainz Protocol Configuration") = "")
+        Until(Function() Window(Main) = "")
         Process.Start("rm", "-rf " & Root).WaitForExit()
     End Sub
 End Class

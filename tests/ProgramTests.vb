@@ -1,13 +1,11 @@
 ' Each test runs the program as a user would; tests share one display, so they run one at a time.
 Public Class ProgramTests
-    Private Const Main = "Trainz Protocol Configuration"
-
     <Fact>
     Public Sub Start_ListsTheVersions_AndPickingOneShowsItsBuild()
         Using drive As New Drive()
             drive.List = {"/Trainz/TS12/Trainz.exe", "", "/Trainz/TRS19/Trainz.exe", "/Gone/Trainz.exe"}
             drive.Start("Trainz/TS12:61388", "Trainz/TRS19:49922")
-            Assert.True(Drive.Until(Function() Drive.Window(Main) <> ""))
+            Assert.True(Drive.Until(Function() Drive.Window(Drive.Main) <> ""))
             Assert.Equal("", Drive.Window("Settings to change"))
 
             Drive.Pick(1)
@@ -81,7 +79,7 @@ Public Class ProgramTests
             Assert.True(Drive.Until(Function() File.Exists(drive.Root & "/program/trainzversions.dat")))
             Assert.Equal({"/Trainz/TRS19/Trainz.exe", "/Trainz/TS12/Trainz.exe"}, drive.List.OrderBy(Function(entry) entry))
             ' The restarted program shows them, and the one that searched has ended.
-            Assert.True(Drive.Until(Function() Drive.Window(Main) <> "" AndAlso Drive.Output("pgrep", "-c -fx ""/usr/bin/mono /program/TrainzProtocolChanger.exe""") = "1"))
+            Assert.True(Drive.Until(Function() Drive.Window(Drive.Main) <> "" AndAlso Drive.Output("pgrep", "-c -fx ""/usr/bin/mono /program/TrainzProtocolChanger.exe""") = "1"))
 
             Drive.Pick(Array.IndexOf(drive.List, "/Trainz/TRS19/Trainz.exe"))
             Assert.True(Drive.Until(Function() Drive.Window("/Trainz/TRS19/ - Build 49922") <> ""))
@@ -95,7 +93,7 @@ Public Class ProgramTests
             drive.Start("Trainz/TS12:61388")
             Drive.Press("Rebuild the Version Database")
             Assert.True(Drive.Until(Function() File.Exists(drive.Root & "/program/trainzversions.dat") AndAlso drive.List.SequenceEqual({"/Trainz/TS12/Trainz.exe"})))
-            Assert.True(Drive.Until(Function() Drive.Window(Main) <> ""))
+            Assert.True(Drive.Until(Function() Drive.Window(Drive.Main) <> ""))
         End Using
     End Sub
 End Class
