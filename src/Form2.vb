@@ -23,10 +23,10 @@ Public Class Form2
                     Dim directories = My.Computer.FileSystem.GetDirectories(d.RootDirectory.Name, FileIO.SearchOption.SearchTopLevelOnly)
                     For Each secondrun As String In directories
                         My.Application.DoEvents()
-                        ' A folder that cannot be read ends the search of this top-level folder
-                        ' only; the rest of the drive is still searched.
+                        ' A folder that cannot be read is skipped on its own; the rest of the drive
+                        ' is still searched.
                         Try
-                            Dim norderix = My.Computer.FileSystem.GetFiles(secondrun, FileIO.SearchOption.SearchAllSubDirectories, "Trainz.exe")
+                            Dim norderix = FindFiles(secondrun, "Trainz.exe")
                             If norderix.Count > 0 Then
                                 For counter As Integer = 0 To norderix.Count - 1
                                     ' Any match with "bin" anywhere in its path is skipped, and
@@ -55,4 +55,19 @@ Public Class Form2
         ' The restart runs on the UI thread, where the old instance can end.
         Me.Invoke(New MethodInvoker(AddressOf Application.Restart))
     End Sub
+
+    ' Finds name in folder and all its subfolders, skipping each subfolder that cannot be read.
+    ' Linked subfolders are not followed, as a link that leads back up would never let it end.
+    Private Function FindFiles(ByVal folder As String, ByVal name As String) As List(Of String)
+        Dim found As New List(Of String)(My.Computer.FileSystem.GetFiles(folder, FileIO.SearchOption.SearchTopLevelOnly, name))
+        For Each subfolder As String In My.Computer.FileSystem.GetDirectories(folder)
+            Try
+                If (IO.File.GetAttributes(subfolder) And IO.FileAttributes.ReparsePoint) = 0 Then
+                    found.AddRange(FindFiles(subfolder, name))
+                End If
+            Catch ex As Exception
+            End Try
+        Next
+        Return found
+    End Function
 End Class

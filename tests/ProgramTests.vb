@@ -75,6 +75,9 @@ Public Class ProgramTests
     <Fact>
     Public Sub Search_ListsTheInstallsOfTheDrive_AndRestartsIntoThem()
         Using drive As New Drive()
+            ' A folder beside the installs that the program can't read is skipped on its own.
+            Directory.CreateDirectory(drive.Root & "/Trainz/Locked")
+            Drive.Output("chmod", "000 " & drive.Root & "/Trainz/Locked")
             drive.Start("Trainz/TS12:61388", "Trainz/TRS19:49922", "Trainz/Archive/bin/TS10:48000")
             Assert.True(Drive.Until(Function() File.Exists(drive.Root & "/program/trainzversions.dat")))
             Assert.Equal({"/Trainz/TRS19/Trainz.exe", "/Trainz/TS12/Trainz.exe"}, drive.List.OrderBy(Function(entry) entry))
