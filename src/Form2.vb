@@ -6,19 +6,17 @@ Public Class Form2
     End Sub
 
     Private Sub BackgroundWorker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundWorker1.DoWork
-        ' The worker sets label text from its own thread, so this check is turned off to let those
-        ' writes through without an exception.
-        CheckForIllegalCrossThreadCalls = False
+        ' The labels belong to the UI thread, so the worker sets their text through Invoke.
         Application.DoEvents()
         My.Application.DoEvents()
-        Label4.Text = "Status: Gathering Information..."
+        Me.Invoke(New MethodInvoker(Sub() Label4.Text = "Status: Gathering Information..."))
         Application.DoEvents()
         For Each d As System.IO.DriveInfo In My.Computer.FileSystem.Drives
             If Not (d.IsReady) Then
             Else
                 If d.DriveType <> System.IO.DriveType.Fixed And d.DriveType <> System.IO.DriveType.Removable Then
                 Else
-                    Label4.Text = "Status: Currently on drive " + d.RootDirectory.Name + "..."
+                    Me.Invoke(New MethodInvoker(Sub() Label4.Text = "Status: Currently on drive " + d.RootDirectory.Name + "..."))
                     My.Application.DoEvents()
                     Dim directories = My.Computer.FileSystem.GetDirectories(d.RootDirectory.Name, FileIO.SearchOption.SearchTopLevelOnly)
                     For Each secondrun As String In directories
@@ -37,7 +35,7 @@ Public Class Form2
                                         references = references + norderix(counter).ToString + ControlChars.Cr
                                         ' Str puts a leading space before positive numbers, so 1
                                         ' shows as " 1".
-                                        Label3.Text = Str(Val(Label3.Text) + 1)
+                                        Me.Invoke(New MethodInvoker(Sub() Label3.Text = Str(Val(Label3.Text) + 1)))
                                     End If
                                 Next
                             End If
@@ -49,7 +47,7 @@ Public Class Form2
                 End If
             End If
         Next
-        Label4.Text = "Status: Adding information to file..."
+        Me.Invoke(New MethodInvoker(Sub() Label4.Text = "Status: Adding information to file..."))
         Application.DoEvents()
         My.Computer.FileSystem.WriteAllText(Application.StartupPath + "/trainzversions.dat", references, False)
         ' The restart runs on the UI thread, where the old instance can end.
