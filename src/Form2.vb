@@ -68,4 +68,13 @@ Public Class Form2
         Next
         Return found
     End Function
+
+    Private Sub BackgroundWorker1_RunWorkerCompleted(ByVal sender As System.Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BackgroundWorker1.RunWorkerCompleted
+        ' The program cannot go on without the list, so a search or write that failed in the
+        ' worker ends it at once, before Form1 reads the list when this dialog closes.
+        If e.Error IsNot Nothing Then
+            MsgBox(e.Error.Message, MsgBoxStyle.Critical, "Error")
+            End
+        End If
+    End Sub
 End Class
