@@ -27,9 +27,9 @@ Public Class Form2
                             Dim norderix = FindFiles(secondrun, "Trainz.exe")
                             If norderix.Count > 0 Then
                                 For counter As Integer = 0 To norderix.Count - 1
-                                    ' Any match with "bin" anywhere in its path is skipped, and
-                                    ' the match is case-sensitive.
-                                    If Not (norderix(counter).Contains("bin")) Then
+                                    ' Any match with a "bin" folder anywhere in its path is
+                                    ' skipped, and the match is case-sensitive.
+                                    If Not (norderix(counter).Contains(IO.Path.DirectorySeparatorChar & "bin" & IO.Path.DirectorySeparatorChar)) Then
                                         ' Paths are separated by a carriage return alone, with no
                                         ' line feed.
                                         references = references + norderix(counter).ToString + ControlChars.Cr
