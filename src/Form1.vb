@@ -88,6 +88,8 @@ Public Class Form1
                 reg3 = Registry.ClassesRoot.CreateSubKey(".cdp2")
                 reg3.SetValue("", "cdp2file", Microsoft.Win32.RegistryValueKind.String)
                 reg3.Close()
+            Else
+                reg3.Close()
             End If
 
             Dim reg4 As Microsoft.Win32.RegistryKey = Registry.ClassesRoot.OpenSubKey("cdpfile\\Shell\\Open\\Command", True)
@@ -126,6 +128,7 @@ Public Class Form1
 
                 reg6 = Registry.ClassesRoot.CreateSubKey("cdp2file\\DefaultIcon")
                 reg6.SetValue("", Chr(34) + ListBox1.SelectedItem + "\bin\ContentManager.exe" + Chr(34) + ",34")
+                reg6.Close()
                 reg6 = Registry.ClassesRoot.CreateSubKey("cdp2file\\Shell\\Open\\Command")
             End If
 
@@ -155,7 +158,7 @@ Public Class Form1
                     reg6.Close()
 
                     reg6 = Registry.ClassesRoot.CreateSubKey("cmpafile\\DefaultIcon")
-                    reg6.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + ",-35" + Chr(34))
+                    reg6.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + ",-35")
                     reg6.Close()
 
                     reg6 = Registry.ClassesRoot.CreateSubKey("cmpafile\\Shell\\Open\\Command")
@@ -170,6 +173,8 @@ Public Class Form1
                     reg7.Close()
                 Catch ex As Exception
                 End Try
+            Else
+                reg5.Close()
             End If
         End If
 
