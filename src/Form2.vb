@@ -1,5 +1,5 @@
 Public Class Form2
-    Dim references As String
+    Dim versionList As String
 
     Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         BackgroundWorker1.RunWorkerAsync()
@@ -19,20 +19,20 @@ Public Class Form2
                     Me.Invoke(New MethodInvoker(Sub() Label4.Text = "Status: Currently on drive " + d.RootDirectory.Name + "..."))
                     My.Application.DoEvents()
                     Dim directories = My.Computer.FileSystem.GetDirectories(d.RootDirectory.Name, FileIO.SearchOption.SearchTopLevelOnly)
-                    For Each secondrun As String In directories
+                    For Each topFolder As String In directories
                         My.Application.DoEvents()
                         ' A folder that cannot be read is skipped on its own; the rest of the drive
                         ' is still searched.
                         Try
-                            Dim norderix = FindFiles(secondrun, "Trainz.exe")
-                            If norderix.Count > 0 Then
-                                For counter As Integer = 0 To norderix.Count - 1
+                            Dim matches = FindFiles(topFolder, "Trainz.exe")
+                            If matches.Count > 0 Then
+                                For counter As Integer = 0 To matches.Count - 1
                                     ' Any match with a "bin" folder anywhere in its path is
                                     ' skipped, and the match is case-sensitive.
-                                    If Not (norderix(counter).Contains(IO.Path.DirectorySeparatorChar & "bin" & IO.Path.DirectorySeparatorChar)) Then
+                                    If Not (matches(counter).Contains(IO.Path.DirectorySeparatorChar & "bin" & IO.Path.DirectorySeparatorChar)) Then
                                         ' Paths are separated by a carriage return alone, with no
                                         ' line feed.
-                                        references = references + norderix(counter).ToString + ControlChars.Cr
+                                        versionList = versionList + matches(counter) + ControlChars.Cr
                                         ' Str puts a leading space before positive numbers, so 1
                                         ' shows as " 1".
                                         Me.Invoke(New MethodInvoker(Sub() Label3.Text = Str(Val(Label3.Text) + 1)))
@@ -49,7 +49,7 @@ Public Class Form2
         Next
         Me.Invoke(New MethodInvoker(Sub() Label4.Text = "Status: Adding information to file..."))
         Application.DoEvents()
-        My.Computer.FileSystem.WriteAllText(Application.StartupPath + "/trainzversions.dat", references, False)
+        My.Computer.FileSystem.WriteAllText(Application.StartupPath + "/trainzversions.dat", versionList, False)
         ' The restart runs on the UI thread, where the old instance can end.
         Me.Invoke(New MethodInvoker(AddressOf Application.Restart))
     End Sub
