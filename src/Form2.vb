@@ -12,10 +12,8 @@ Public Class Form2
         Me.Invoke(New MethodInvoker(Sub() Label4.Text = "Status: Gathering Information..."))
         Application.DoEvents()
         For Each d As System.IO.DriveInfo In My.Computer.FileSystem.Drives
-            If Not (d.IsReady) Then
-            Else
-                If d.DriveType <> System.IO.DriveType.Fixed And d.DriveType <> System.IO.DriveType.Removable Then
-                Else
+            If d.IsReady Then
+                If d.DriveType = System.IO.DriveType.Fixed Or d.DriveType = System.IO.DriveType.Removable Then
                     Me.Invoke(New MethodInvoker(Sub() Label4.Text = "Status: Currently on drive " + d.RootDirectory.Name + "..."))
                     My.Application.DoEvents()
                     Dim directories = My.Computer.FileSystem.GetDirectories(d.RootDirectory.Name, FileIO.SearchOption.SearchTopLevelOnly)
