@@ -93,9 +93,6 @@ Public Class Form1
             End If
 
             Dim reg4 As Microsoft.Win32.RegistryKey = Registry.ClassesRoot.OpenSubKey("cdpfile\\Shell\\Open\\Command", True)
-            Try
-            Catch ex As Exception
-            End Try
             If reg4 Is Nothing Then
                 reg4 = Registry.ClassesRoot.CreateSubKey("cdpfile")
                 reg4.SetValue("", "Content Dispatcher Pack", Microsoft.Win32.RegistryValueKind.String)
