@@ -71,7 +71,7 @@ Public Class Form1
 
             ' For that folder the command becomes "C:\Trainz\TS12\bin\ContentManager.exe" "%1",
             ' and the shell replaces %1 with the clicked link or file.
-            reg.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + " " + Chr(34) + "%1" + Chr(34), Microsoft.Win32.RegistryValueKind.String)
+            reg.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe" + ControlChars.Quote + " " + ControlChars.Quote + "%1" + ControlChars.Quote, Microsoft.Win32.RegistryValueKind.String)
             reg.Close()
         End If
 
@@ -99,7 +99,7 @@ Public Class Form1
                 reg4.Close()
 
                 reg4 = Registry.ClassesRoot.CreateSubKey("cdpfile\\DefaultIcon")
-                reg4.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + ",34")
+                reg4.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe" + ControlChars.Quote + ",34")
                 reg4.Close()
                 reg4 = Registry.ClassesRoot.CreateSubKey("cdpfile\\Shell\\Open\\Command")
 
@@ -107,11 +107,11 @@ Public Class Form1
 
             ' The open command is written whether or not the key already existed, so picking
             ' another version repoints an existing file class.
-            reg4.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + " " + Chr(34) + "%1" + Chr(34), Microsoft.Win32.RegistryValueKind.String)
+            reg4.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe" + ControlChars.Quote + " " + ControlChars.Quote + "%1" + ControlChars.Quote, Microsoft.Win32.RegistryValueKind.String)
             reg4.Close()
             Try
                 reg4 = Registry.ClassesRoot.OpenSubKey("cdpfile\\DefaultIcon", True)
-                reg4.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + ",34")
+                reg4.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe" + ControlChars.Quote + ",34")
                 reg4.Close()
             Catch ex As Exception
             End Try
@@ -124,16 +124,16 @@ Public Class Form1
                 reg6.Close()
 
                 reg6 = Registry.ClassesRoot.CreateSubKey("cdp2file\\DefaultIcon")
-                reg6.SetValue("", Chr(34) + ListBox1.SelectedItem + "\bin\ContentManager.exe" + Chr(34) + ",34")
+                reg6.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "\bin\ContentManager.exe" + ControlChars.Quote + ",34")
                 reg6.Close()
                 reg6 = Registry.ClassesRoot.CreateSubKey("cdp2file\\Shell\\Open\\Command")
             End If
 
-            reg6.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + " " + Chr(34) + "%1" + Chr(34), Microsoft.Win32.RegistryValueKind.String)
+            reg6.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe" + ControlChars.Quote + " " + ControlChars.Quote + "%1" + ControlChars.Quote, Microsoft.Win32.RegistryValueKind.String)
             reg6.Close()
             Try
                 Dim reg5 As Microsoft.Win32.RegistryKey = Registry.ClassesRoot.OpenSubKey("cdp2file\\DefaultIcon", True)
-                reg5.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + ",34")
+                reg5.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe" + ControlChars.Quote + ",34")
                 reg5.Close()
             Catch ex As Exception
             End Try
@@ -155,18 +155,18 @@ Public Class Form1
                     reg6.Close()
 
                     reg6 = Registry.ClassesRoot.CreateSubKey("cmpafile\\DefaultIcon")
-                    reg6.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + ",-35")
+                    reg6.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe" + ControlChars.Quote + ",-35")
                     reg6.Close()
 
                     reg6 = Registry.ClassesRoot.CreateSubKey("cmpafile\\Shell\\Open\\Command")
                 End If
 
-                reg6.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe" + Chr(34) + " " + Chr(34) + "%1" + Chr(34), Microsoft.Win32.RegistryValueKind.String)
+                reg6.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe" + ControlChars.Quote + " " + ControlChars.Quote + "%1" + ControlChars.Quote, Microsoft.Win32.RegistryValueKind.String)
                 reg6.Close()
 
                 Try
                     Dim reg7 As Microsoft.Win32.RegistryKey = Registry.ClassesRoot.OpenSubKey("cmpafile\\DefaultIcon", True)
-                    reg7.SetValue("", Chr(34) + ListBox1.SelectedItem + "bin\ContentManager.exe, -421" + Chr(34))
+                    reg7.SetValue("", ControlChars.Quote + ListBox1.SelectedItem + "bin\ContentManager.exe, -421" + ControlChars.Quote)
                     reg7.Close()
                 Catch ex As Exception
                 End Try
